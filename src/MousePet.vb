@@ -34,6 +34,11 @@ Public Class frmPet
         Me.TopMost = True
     End Sub
 
+    ' The tray icon goes before the form closes; left behind, its finalizer fails once X is gone.
+    Private Sub frmPet_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        NotifyIcon1.Visible = False
+    End Sub
+
     Private Sub MoveToMouse() Handles _Timer.Tick
         ' Keeps the cursor 25 pixels in from the top-left corner; the paint step adds the same
         ' offset back.
@@ -49,7 +54,7 @@ Public Class frmPet
     End Sub
 
     ' Shortcuts
-    Private Sub NotifyIcon1_Click(sender As Object, e As MouseEventArgs) Handles NotifyIcon1.Click
+    Private Sub NotifyIcon1_Click(sender As Object, e As MouseEventArgs) Handles NotifyIcon1.MouseClick
         If e.Button = MouseButtons.Right Then
             Me.Close()
         Else
