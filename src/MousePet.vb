@@ -104,8 +104,9 @@ Public Class Logic
         ' Takes the text after the last dot, or the whole path if there is no dot, and compares it
         ' case-sensitively.
         If FilePath.Substring(FilePath.LastIndexOf(".") + 1) = "pet" Then
-
+            Return Graphics.FromImage(Image.FromFile(FilePath))
         End If
+        Return Nothing
 
     End Function
 
