@@ -66,7 +66,7 @@ Public Class frmPet
 
 
     Private Sub desPainter_Paint(sender As Object, e As PaintEventArgs) Handles Me.Paint
-        Dim g As Graphics = Me.CreateGraphics
+        Dim g As Graphics = e.Graphics
 
         ' Adding 25,25 back gives the cursor position, so it must match the offset in MoveToMouse.
         For Each Poly In Data.GetPolys(Me.Location + New Point(25, 25))

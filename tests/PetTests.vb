@@ -6,6 +6,9 @@ Public Class PetTests
         Public Sub ClickWith(Button As MouseButtons)
             OnClick(New MouseEventArgs(Button, 1, 0, 0, 0))
         End Sub
+        Public Sub PaintOn(Picture As Bitmap)
+            OnPaint(New PaintEventArgs(Graphics.FromImage(Picture), ClientRectangle))
+        End Sub
     End Class
 
     Private Class Canvas
@@ -55,6 +58,11 @@ Public Class PetTests
             Canvas.Stroke(MouseButtons.Left, New Point(10, 10), New Point(20, 30), New Point(40, 35))
         End Using
         Assert.Equal({New Point(10, 10), New Point(20, 30), New Point(40, 35)}, Polys.Last)
+        ' The pet paints its lines through the paint's own Graphics.
+        Using Pet As New Pet, Picture As New Bitmap(50, 50)
+            Pet.PaintOn(Picture)
+            Assert.Equal(Color.Red.ToArgb, Picture.GetPixel(20, 30).ToArgb)
+        End Using
     End Sub
 
     <Fact>
