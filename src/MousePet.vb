@@ -54,7 +54,7 @@ Public Class frmPet
     End Sub
 
     ' Shortcuts
-    Private Sub NotifyIcon1_Click(sender As Object, e As MouseEventArgs) Handles NotifyIcon1.MouseClick
+    Private Sub NotifyIcon1_MouseClick(sender As Object, e As MouseEventArgs) Handles NotifyIcon1.MouseClick
         If e.Button = MouseButtons.Right Then
             Me.Close()
         Else
@@ -65,7 +65,7 @@ Public Class frmPet
 #Region "Drawing"
 
 
-    Private Sub desPainter_Paint(sender As Object, e As PaintEventArgs) Handles Me.Paint
+    Private Sub frmPet_Paint(sender As Object, e As PaintEventArgs) Handles Me.Paint
         Dim g As Graphics = e.Graphics
 
         ' Adding 25,25 back gives the cursor position, so it must match the offset in MoveToMouse.
