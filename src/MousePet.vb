@@ -85,7 +85,7 @@ Public Class frmPet
     Private Sub Draw()
         Draw(Pens.Black)
     End Sub
-    Private Sub Draw(Poly As Pen)
+    Private Sub Draw(Pen As Pen)
 
     End Sub
 
