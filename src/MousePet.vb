@@ -1,5 +1,4 @@
 Option Explicit On
-Imports System.Drawing.Size
 Imports System.Runtime.InteropServices
 
 Public Class frmPet
